@@ -1,0 +1,3 @@
+<?php
+// Stand-in for the bundled web application's front page.
+echo "OutputTime Server is running.\n";
