@@ -2,24 +2,25 @@ Imports System.Configuration
 Imports System.IO
 
 ''' <summary>
-''' Runs the real Main form on a root folder of the test's own, built from the Settings.ini and
-''' templates that the build copies beside the program.
+''' Runs the real Main form on a root folder of the test's own: the stand-ins of stubs/root, with
+''' the Settings.ini and templates that the build copies beside the program, and the sc stand-in of
+''' stubs/bin first on PATH, keeping its services under the root.
 ''' </summary>
 Public Class MainTests
     Implements IDisposable
 
-    Private ReadOnly _root As String = Path.Combine(Path.GetTempPath(), "otsm-" + Guid.NewGuid().ToString("N"))
+    Private Shared ReadOnly ServiceNames As String() = {"OutputTimeApache", "OutputTimeMySQL", "OutputTimeNotification"}
+    Private ReadOnly _root As String = Path.Combine(Path.GetTempPath(), "otsm-test")
+    Private ReadOnly _state As String = Path.Combine(_root, "sc")
 
     Public Sub New()
         Dim built As String = AppDomain.CurrentDomain.BaseDirectory
-        Directory.CreateDirectory(Path.Combine(_root, "settings"))
-        For Each template In Directory.GetFiles(Path.Combine(built, "settings"))
-            File.Copy(template, Path.Combine(_root, "settings", Path.GetFileName(template)))
-        Next
-        File.Copy(Path.Combine(built, "Settings.ini"), Path.Combine(_root, "Settings.ini"))
-        For Each folder In {"apache2\conf", "mysql", "php", "www"}
-            Directory.CreateDirectory(Path.Combine(_root, folder.Replace("\", "/")))
-        Next
+        Dim stubs As String = Path.GetFullPath(Path.Combine(built, "../../../../stubs"))
+        If Directory.Exists(_root) Then
+            Directory.Delete(_root, True)
+        End If
+        Directory.CreateDirectory(_root)
+        Process.Start("cp", String.Format("-r ""{0}/root/."" ""{1}/settings"" ""{1}/Settings.ini"" ""{2}""", stubs, built, _root)).WaitForExit()
 
         ' Points the program's RootPath at this root through the test assembly's own config file.
         Dim map As New ExeConfigurationFileMap With {.ExeConfigFilename = AppDomain.CurrentDomain.SetupInformation.ConfigurationFile}
@@ -28,17 +29,34 @@ Public Class MainTests
         config.AppSettings.Settings.Add("RootPath", _root)
         config.Save()
         ConfigurationManager.RefreshSection("appSettings")
+
         Directory.SetCurrentDirectory(_root)
+        Environment.SetEnvironmentVariable("SC_STATE", _state)
+        If Not Environment.GetEnvironmentVariable("PATH").StartsWith(stubs) Then
+            Environment.SetEnvironmentVariable("PATH", Path.Combine(stubs, "bin") + ":" + Environment.GetEnvironmentVariable("PATH"))
+        End If
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        For Each name In ServiceNames
+            If Directory.Exists(Path.Combine(_state, name)) Then
+                Service.UninstallService(name)
+            End If
+        Next
         Directory.SetCurrentDirectory(Path.GetTempPath())
-        Directory.Delete(_root, True)
     End Sub
 
     Private Function Text(ParamArray parts() As String) As String
         Return File.ReadAllText(Path.Combine(_root, Path.Combine(parts)))
     End Function
+
+    ''' <summary>
+    ''' Clicks a control as a user does: the Start and Stop buttons are hidden, their pictures take
+    ''' the clicks.
+    ''' </summary>
+    Private Shared Sub Click(ByVal control As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(control, {EventArgs.Empty})
+    End Sub
 
     <Fact>
     Sub LoadRewritesConfigurationFromSettings()
@@ -71,5 +89,69 @@ Public Class MainTests
         Assert.Equal("8124", conf.Read("port", "notification", Nothing))
         Assert.Equal("localhost", conf.Read("address", "notification", Nothing))
         Assert.Equal("""" + Path.Combine(_root, "log") + "\""", conf.Read("log_path", "notification", Nothing))
+    End Sub
+
+    <Fact>
+    Sub StartInstallsAndStartsEnabledServices()
+        Using form As New Main()
+            form.Show()
+            Click(form.picStart)
+
+            Assert.Equal("Running", form.Tag)
+            Assert.Equal("Running", form.lblApacheServiceStatus.Text)
+            Assert.Equal("Running", form.lblMySQLServiceStatus.Text)
+            Assert.Equal("http://localhost:8123", form.lnkStatus.Text)
+        End Using
+
+        Assert.Equal("""" + _root + "/apache2\bin\outputtime_httpd.exe"" -k runservice", Text("sc", "OutputTimeApache", "binPath"))
+        Assert.Equal("""" + _root + "/mysql\bin\outputtime_mysqld.exe"" OutputTimeMySQL", Text("sc", "OutputTimeMySQL", "binPath"))
+        Assert.Equal("""" + _root + "/mysqlfail.bat""", Text("sc", "OutputTimeMySQL", "command"))
+        Assert.Equal("""" + _root + "/srvany.exe""", Text("sc", "OutputTimeNotification", "binPath"))
+        Assert.All(ServiceNames, Sub(name) Assert.True(File.Exists(Path.Combine(_state, name, "pid"))))
+
+        Dim batch As String = _root + "/www/application\third_party\webhook\ot-notification.bat"
+        Assert.Equal("""" + batch + """", RegistryHelper.GetValue("SYSTEM\CurrentControlSet\Services\OutputTimeNotification\Parameters", "Application"))
+        Assert.StartsWith("""" + _root + "/php/outputtime_php.exe""", File.ReadAllText(batch.Replace("\", "/")))
+        Dim envPath As String = RegistryHelper.GetValue("SYSTEM\CurrentControlSet\Control\Session Manager\Environment", "PATH") + ";"
+        Assert.Contains(";" + _root + "/apache2/bin\;", envPath)
+        Assert.Contains(";" + _root + "/php\;", envPath)
+        Assert.Contains(";" + _root + "/mysql/bin\;", envPath)
+
+        ' BackupDB's mysqldump runs on its own and waits for the new server to answer.
+        Dim dump As String = ""
+        For i As Integer = 1 To 60
+            For Each backup In Directory.GetFiles(Path.Combine(_root, "backup"), "outputtime-backup-*.sql")
+                dump = File.ReadAllText(backup)
+            Next
+            If dump.Contains("-- Dump completed") Then
+                Exit For
+            End If
+            Threading.Thread.Sleep(500)
+        Next
+        Assert.Contains("CREATE TABLE `settings`", dump)
+    End Sub
+
+    <Fact>
+    Sub StopRemovesServicesAndEndsTheirProcesses()
+        Using form As New Main()
+            form.Show()
+            Click(form.picStart)
+            Dim started As Process() = ServiceNames.Select(Function(name) Process.GetProcessById(CInt(Text("sc", name, "pid")))).ToArray()
+
+            Click(form.picStop)
+
+            Assert.Equal("Stopped", form.Tag)
+            Assert.Equal("Stopped", form.lblFullStatus.Text)
+            Assert.Equal("Stopped", form.lblApacheServiceStatus.Text)
+            Assert.Equal("Stopped", form.lblMySQLServiceStatus.Text)
+            Assert.Empty(Directory.GetDirectories(_state))
+            Assert.All(started, Sub(service) Assert.True(service.HasExited))
+        End Using
+    End Sub
+
+    <Fact>
+    Sub InstallServiceFailsWhenScFails()
+        Assert.True(Service.InstallService("OutputTimeApache", "Test", "Test", "true", Nothing))
+        Assert.False(Service.InstallService("OutputTimeApache", "Test", "Test", "true", Nothing))
     End Sub
 End Class
