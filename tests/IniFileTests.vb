@@ -1,7 +1,13 @@
 Imports System.IO
 
 Public Class IniFileTests
+    Implements IDisposable
+
     Private ReadOnly _path As String = Path.GetTempFileName()
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        File.Delete(_path)
+    End Sub
 
     <Fact>
     Sub ReadGivesDefaultForMissingFileSectionOrKey()

@@ -13,8 +13,6 @@ Namespace My.Resources
 
         Private resourceMan As Global.System.Resources.ResourceManager
 
-        Private resourceCulture As Global.System.Globalization.CultureInfo
-
         '''<summary>
         '''  Returns the cached ResourceManager instance used by this class.
         '''</summary>
@@ -29,65 +27,51 @@ Namespace My.Resources
             End Get
         End Property
 
-        '''<summary>
-        '''  Overrides the current thread's CurrentUICulture property for all
-        '''  resource lookups using this strongly typed resource class.
-        '''</summary>
-        <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>
-        Friend Property Culture() As Global.System.Globalization.CultureInfo
-            Get
-                Return resourceCulture
-            End Get
-            Set(ByVal value As Global.System.Globalization.CultureInfo)
-                resourceCulture = value
-            End Set
-        End Property
-
         Friend ReadOnly Property close() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = ResourceManager.GetObject("close", resourceCulture)
+                Dim obj As Object = ResourceManager.GetObject("close")
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
 
         Friend ReadOnly Property outputtime_server_transparency() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = ResourceManager.GetObject("outputtime_server_transparency", resourceCulture)
+                Dim obj As Object = ResourceManager.GetObject("outputtime_server_transparency")
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
 
         Friend ReadOnly Property start_active() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = ResourceManager.GetObject("start_active", resourceCulture)
+                Dim obj As Object = ResourceManager.GetObject("start_active")
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
 
         Friend ReadOnly Property start_disable() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = ResourceManager.GetObject("start_disable", resourceCulture)
+                Dim obj As Object = ResourceManager.GetObject("start_disable")
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
 
         Friend ReadOnly Property stop_active() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = ResourceManager.GetObject("stop_active", resourceCulture)
+                Dim obj As Object = ResourceManager.GetObject("stop_active")
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
 
         Friend ReadOnly Property stop_disable() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = ResourceManager.GetObject("stop_disable", resourceCulture)
+                Dim obj As Object = ResourceManager.GetObject("stop_disable")
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
 
         Friend ReadOnly Property tick() As System.Drawing.Bitmap
             Get
-                Dim obj As Object = ResourceManager.GetObject("tick", resourceCulture)
+                Dim obj As Object = ResourceManager.GetObject("tick")
                 Return CType(obj, System.Drawing.Bitmap)
             End Get
         End Property
