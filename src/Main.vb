@@ -505,6 +505,7 @@ Public Class Main
             processInfo.Arguments = "--port=" + _sqlPort + " --user=""" + _localDBUsername + """ --password=""" + _localDBPassword + """ --result-file=""" + backupPath + """ """ + _localDBName + """"
             process.StartInfo = processInfo
             process.Start()
+            process.WaitForExit()
             ChangeStatus("MySQL backup saved at : " + backupPath)
             ChangeStatus("MySQL DB backup completed.")
         Catch ex As Exception

@@ -117,18 +117,10 @@ Public Class MainTests
         Assert.Contains(";" + _root + "/php\;", envPath)
         Assert.Contains(";" + _root + "/mysql/bin\;", envPath)
 
-        ' BackupDB's mysqldump runs on its own and waits for the new server to answer.
-        Dim dump As String = ""
-        For i As Integer = 1 To 60
-            For Each backup In Directory.GetFiles(Path.Combine(_root, "backup"), "outputtime-backup-*.sql")
-                dump = File.ReadAllText(backup)
-            Next
-            If dump.Contains("-- Dump completed") Then
-                Exit For
-            End If
-            Threading.Thread.Sleep(500)
-        Next
+        ' BackupDB waits for mysqldump, so the dump is whole once Start returns.
+        Dim dump As String = File.ReadAllText(Directory.GetFiles(Path.Combine(_root, "backup"), "outputtime-backup-*.sql").Single())
         Assert.Contains("CREATE TABLE `settings`", dump)
+        Assert.Contains("-- Dump completed", dump)
     End Sub
 
     <Fact>
