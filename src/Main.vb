@@ -453,6 +453,9 @@ Public Class Main
     Private Sub ParseConfig(ByVal inFile As String, ByVal outFile As String)
         Try
             Dim content As String = ReadFile(inFile)
+            If content Is Nothing Then
+                Exit Sub
+            End If
 
             ' Placeholders are matched literally and case-sensitively, the default compare mode of
             ' Replace.

@@ -92,6 +92,18 @@ Public Class MainTests
     End Sub
 
     <Fact>
+    Sub LoadKeepsLiveConfigurationWhenItsTemplateIsMissing()
+        File.Delete(Path.Combine(_root, "settings", "php.ini"))
+        File.WriteAllText(Path.Combine(_root, "php", "php.ini"), "working")
+
+        Using form As New Main()
+            form.Show()
+        End Using
+
+        Assert.Equal("working", Text("php", "php.ini"))
+    End Sub
+
+    <Fact>
     Sub StartInstallsAndStartsEnabledServices()
         Using form As New Main()
             form.Show()
