@@ -260,6 +260,7 @@ Public Class Main
                         Dim msg As String = String.Format("{0} file not exists!", _services(svcType, ServiceCategory.ExePath))
                         ChangeStatus(msg)
                         DebugLog.Write(msg)
+                        output.Append(msg).Append(vbCrLf)
                         ' Exit For also skips every later service, so a missing Apache binary
                         ' leaves MySQL and the notification service uninstalled.
                         Exit For
@@ -304,6 +305,7 @@ Public Class Main
                                 picOutputTimeMySQL.Visible = False
                                 lblMySQLServiceStatus.Text = "Stopped"
                         End Select
+                        output.Append(_services(svcType, ServiceCategory.ServiceName)).Append(vbCrLf)
                         Tag = "Stopped"
                         Application.DoEvents()
                     End If
@@ -314,11 +316,16 @@ Public Class Main
             Tag = "Stopped"
             Service.UninstallService(_services(svcType, ServiceCategory.ServiceName))
             ChangeStatus(ex.Message)
+            output.Append(ex.Message).Append(vbCrLf)
             DebugLog.Write("btnStartService_Click", ex)
         End Try
 
-        ChangeStatus("OutputTime Server is running on ")
-        ShowLinkStatus(_urlBase)
+        ' Each service that is missing, fails to install or throws adds a line to output; only an
+        ' empty output reports the server running.
+        If output.Length = 0 Then
+            ChangeStatus("OutputTime Server is running on ")
+            ShowLinkStatus(_urlBase)
+        End If
         EnableServiceButton()
         Cursor = System.Windows.Forms.Cursors.Default
     End Sub

@@ -136,6 +136,20 @@ Public Class MainTests
     End Sub
 
     <Fact>
+    Sub StartWithMissingBinaryShowsTheErrorAndStaysStopped()
+        File.Delete(Path.Combine(_root, "apache2", "bin", "outputtime_httpd.exe"))
+
+        Using form As New Main()
+            form.Show()
+            Click(form.picStart)
+
+            Assert.EndsWith("outputtime_httpd.exe file not exists!", form.lblStatus.Text)
+            Assert.Equal("Stopped", form.Tag)
+            Assert.False(form.lnkStatus.Visible)
+        End Using
+    End Sub
+
+    <Fact>
     Sub StopRemovesServicesAndEndsTheirProcesses()
         Using form As New Main()
             form.Show()
