@@ -88,7 +88,7 @@ Public Class Main
 
             _services(ServiceType.Notification, ServiceCategory.ServiceName) = "OutputTimeNotification"
             _services(ServiceType.Notification, ServiceCategory.DisplayName) = "OutputTime Notification"
-            _services(ServiceType.Notification, ServiceCategory.Description) = "OutputTime MySQL"
+            _services(ServiceType.Notification, ServiceCategory.Description) = "OutputTime Notification"
             _services(ServiceType.Notification, ServiceCategory.ExePath) = _srvany
             _services(ServiceType.Notification, ServiceCategory.Arguments) = ""
             _services(ServiceType.Notification, ServiceCategory.SuccessMessage) = "OutputTime Notification Service installed Successfully."
@@ -167,6 +167,10 @@ Public Class Main
                         Application.DoEvents()
                     Catch ex As Exception
                         output.Append(ex.Message).Append(vbCrLf)
+                    Finally
+                        If svc IsNot Nothing Then
+                            svc.Dispose()
+                        End If
                     End Try
                 End If
             Next
@@ -302,7 +306,7 @@ Public Class Main
                                 UpdateFullStatus(False)
                             Case ServiceType.MySQL
                                 picOutputTimeMySQL.Image = My.Resources.close
-                                picOutputTimeMySQL.Visible = False
+                                picOutputTimeMySQL.Visible = True
                                 lblMySQLServiceStatus.Text = "Stopped"
                         End Select
                         output.Append(_services(svcType, ServiceCategory.ServiceName)).Append(vbCrLf)
