@@ -37,7 +37,7 @@ Public Class Main
     ''' </summary>
     Private _services(2, 8) As String
     Dim _scriptDir As String
-    Dim _proccessPHP As String = "outputtime_php.exe"
+    Dim _phpProcess As String = "outputtime_php.exe"
     Dim _mysqlProcess As String = "outputtime_mysqld.exe"
     Dim _phpExe, _urlBase As String
     Dim _webPort, _sqlPort, _notifyAddress, _notifyPort As String
@@ -61,7 +61,7 @@ Public Class Main
 
             ReadSettings()
             _urlBase = String.Format("http://{0}:{1}", _address, _webPort)
-            _phpExe = Path.Combine(_pathPHP, _proccessPHP)
+            _phpExe = Path.Combine(_pathPHP, _phpProcess)
 
             _services(ServiceType.Apache, ServiceCategory.ServiceName) = "OutputTimeApache"
             _services(ServiceType.Apache, ServiceCategory.DisplayName) = "OutputTime Apache"
@@ -363,9 +363,8 @@ Public Class Main
                         ShutdownMYSQL()
                     Case ServiceType.Notification
                         ' Ends every process with this name, not only one started by the
-                        ' notification service. GetProcessesByName expects the name without
-                        ' ".exe".
-                        CloseExe(Path.GetFileNameWithoutExtension(_proccessPHP))
+                        ' notification service.
+                        CloseExe(_phpProcess)
                 End Select
 
                 Service.UninstallService(_services(svcType, ServiceCategory.ServiceName))
