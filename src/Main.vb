@@ -46,7 +46,6 @@ Public Class Main
 
     Dim _pathApache, _pathMySQL, _pathPHP As String
     Dim _pathLog, _pathConf, _pathMySQLData, _pathWebRoot, _pathResource, _pathBackup, _srvany As String
-    Dim _logFile, _hlogFile, _downLink As String
 
     Dim _isApacheEnabled, _isMySqlEnabled, _isNotificationEnabled As Boolean
 
@@ -339,7 +338,6 @@ Public Class Main
     ''' to Stopped.
     ''' </summary>
     Private Sub StopService()
-        Dim dtoutCheckCount As Short = ServiceType.Apache
         Cursor = System.Windows.Forms.Cursors.WaitCursor
         btnStopService.Enabled = False
         picStop.Enabled = False
@@ -505,7 +503,6 @@ Public Class Main
 
     Private Sub BackupDB()
         Try
-            Dim dateNow As DateTime = Now
             ChangeStatus("MySQL DB backup started.")
             ' The timestamp runs from year to millisecond with escaped literal hyphens, so backups
             ' taken within the same second still get distinct names that sort by time.
@@ -666,8 +663,6 @@ Public Class Main
             _isApacheEnabled = iFile.Read("apache", "SERVICES", "1").Equals("1")
             _isMySqlEnabled = iFile.Read("mysql", "SERVICES", "1").Equals("1")
             _isNotificationEnabled = iFile.Read("notification", "SERVICES", "1").Equals("1")
-
-            _downLink = String.Empty
 
         Catch ex As Exception
             DebugLog.Write(ex)
