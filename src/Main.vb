@@ -208,8 +208,8 @@ Public Class Main
         pnlMySqlService.Visible = False
     End Sub
 
-    Private Sub UpdateFullStatus(val As Boolean)
-        If val Then
+    Private Sub UpdateFullStatus(active As Boolean)
+        If active Then
             lblFullStatus.BackColor = ColorTranslator.FromHtml("#41AD49")
             lblFullStatus.Text = "Active"
         Else
@@ -525,14 +525,14 @@ Public Class Main
 
     Private Sub CloseExe(fileName As String)
         Try
-            Dim myProcess As Process() = Process.GetProcessesByName(Path.GetFileNameWithoutExtension(fileName))
+            Dim processes As Process() = Process.GetProcessesByName(Path.GetFileNameWithoutExtension(fileName))
 
 
-            If myProcess Is Nothing Then
+            If processes Is Nothing Then
                 Exit Sub
             End If
 
-            For Each item In myProcess
+            For Each item In processes
                 item.Kill()
             Next
 
@@ -581,7 +581,7 @@ Public Class Main
 
 
             'create failure process mysql batch file
-            Dim startstr As String
+            Dim checkCommand As String
 
             ' Failure batch: deletes ib_logfile0 and ib_logfile1 from the data folder, starts the
             ' MySQL service again, then runs mysqlcheck on the database and writes its output to
@@ -590,16 +590,16 @@ Public Class Main
             contents = contents & "DEL /F """ & Path.Combine(_pathMySQLData, "ib_logfile1") & """" & vbCrLf
             contents = contents & "net start " & _services(ServiceType.MySQL, ServiceCategory.ServiceName) & vbCrLf
 
-            startstr = String.Format("""{0}\bin\mysqlcheck.exe"" --port={1} --user={2} --password={3} --database {4} > {5}",
-                                     _pathMySQL,
-                                     _sqlPort,
-                                     _localDBUsername,
-                                     _localDBPassword,
-                                     _localDBName,
-                                     Chr(34) + Path.Combine(_scriptDir, "mysqlfail.log") + Chr(34))
+            checkCommand = String.Format("""{0}\bin\mysqlcheck.exe"" --port={1} --user={2} --password={3} --database {4} > {5}",
+                                         _pathMySQL,
+                                         _sqlPort,
+                                         _localDBUsername,
+                                         _localDBPassword,
+                                         _localDBName,
+                                         Chr(34) + Path.Combine(_scriptDir, "mysqlfail.log") + Chr(34))
 
 
-            contents = contents & startstr
+            contents = contents & checkCommand
             fileLoc = Path.Combine(_scriptDir, "mysqlfail.bat")
             WriteFile(fileLoc, contents)
 
@@ -610,10 +610,10 @@ Public Class Main
 
     Private Sub ShutdownMYSQL()
         Try
-            Dim contentFile As String = Path.Combine(_scriptDir, "mysqlshutdown.bat")
+            Dim batchFile As String = Path.Combine(_scriptDir, "mysqlshutdown.bat")
 
             ' Recreated if missing so the shutdown still has a command to run.
-            If Not File.Exists(contentFile) Then
+            If Not File.Exists(batchFile) Then
                 CreateBatchFile()
             End If
 
@@ -621,7 +621,7 @@ Public Class Main
             Dim shutdownMysqlInfo As New ProcessStartInfo
 
             shutdownMysqlInfo.WindowStyle = ProcessWindowStyle.Hidden
-            shutdownMysqlInfo.FileName = contentFile
+            shutdownMysqlInfo.FileName = batchFile
             shutdownMysql.StartInfo = shutdownMysqlInfo
             shutdownMysql.Start()
 
@@ -673,9 +673,9 @@ Public Class Main
     ''' Copies database and notification settings into the web root's conf.ini for the web
     ''' application.
     ''' </summary>
-    Private Sub UpdateSettings(ByVal iFile As String)
+    Private Sub UpdateSettings(ByVal iniPath As String)
         Try
-            Dim iniFile As IniFile = New IniFile(iFile)
+            Dim iniFile As IniFile = New IniFile(iniPath)
             ' Written as host:port, e.g. "localhost:4406" with defaults.
             iniFile.Write("hostname", _address + ":" + _sqlPort, "database")
             iniFile.Write("username", _localDBUsername, "database")
