@@ -30,12 +30,11 @@ Public Class Main
     End Enum
 
     ''' <summary>
-    ''' VB array bounds are inclusive, so this holds 3 rows indexed by ServiceType (0 to 2) and 9
-    ''' columns indexed by ServiceCategory (0 to 8). Adding an enum member means raising the
-    ''' matching bound. Unset cells stay Nothing, as FailureBatchFile does for Apache and
-    ''' Notification.
+    ''' VB array bounds are inclusive, so this holds a row for each ServiceType and a column for
+    ''' each ServiceCategory, up to the last member of each. Unset cells stay Nothing, as
+    ''' FailureBatchFile does for Apache and Notification.
     ''' </summary>
-    Private _services(2, 8) As String
+    Private _services(ServiceType.Notification, ServiceCategory.Enabled) As String
     Dim _scriptDir As String
     Dim _phpProcess As String = "outputtime_php.exe"
     Dim _mysqlProcess As String = "outputtime_mysqld.exe"
