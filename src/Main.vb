@@ -127,7 +127,7 @@ Public Class Main
             ' Each enabled service that is not running, or whose status cannot be read, adds a
             ' line to output. Only an empty output marks the whole stack Running. With no service
             ' enabled, output stays empty and the form reports Running.
-            For svcType As Short = ServiceType.Apache To ServiceType.Notification
+            For svcType As ServiceType = ServiceType.Apache To ServiceType.Notification
                 If _services(svcType, ServiceCategory.Enabled) Then
                     Select Case svcType
                         Case ServiceType.Apache
@@ -222,7 +222,7 @@ Public Class Main
     ''' failure batch and is backed up after install.
     ''' </summary>
     Private Sub StartService()
-        Dim svcType As Short
+        Dim svcType As ServiceType
 
         Dim output As StringBuilder = New StringBuilder()
 
@@ -341,7 +341,7 @@ Public Class Main
         btnStopService.Enabled = False
         picStop.Enabled = False
         HideLinkStatus()
-        For svcType As Short = ServiceType.Apache To ServiceType.Notification
+        For svcType As ServiceType = ServiceType.Apache To ServiceType.Notification
             If _services(svcType, ServiceCategory.Enabled) Then
                 ChangeStatus(_services(svcType, ServiceCategory.ServiceStopMessage))
                 Application.DoEvents()
